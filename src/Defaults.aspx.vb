@@ -9,7 +9,7 @@ Imports Newtonsoft.Json
 Imports System.Web
 
 Partial Public Class CreateCC
-    Inherits System.Web.UI.Page
+    Inherits StringResourcePage
 
     Private Shared ReadOnly log As log4net.ILog = log4net.LogManager.GetLogger(System.Reflection.MethodBase.GetCurrentMethod().DeclaringType)
 

@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Imports Newtonsoft.Json
 
 Partial Public Class ELROLIACreateCC
-    Inherits System.Web.UI.Page
+    Inherits StringResourcePage
 
     Private Shared ReadOnly log As log4net.ILog = log4net.LogManager.GetLogger(System.Reflection.MethodBase.GetCurrentMethod().DeclaringType)
 

@@ -12,7 +12,7 @@ Imports System.Web
 ''' assigns them to these fields before Load runs.
 ''' </summary>
 Public Class Result
-    Inherits System.Web.UI.Page
+    Inherits StringResourcePage
     Implements System.Web.SessionState.IRequiresSessionState
 
     Protected WithEvents hdLanguage As Global.System.Web.UI.HtmlControls.HtmlInputHidden

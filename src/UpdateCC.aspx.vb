@@ -19,7 +19,7 @@ Imports Newtonsoft.Json
 
 
 Partial Public Class UpdateCC
-    Inherits System.Web.UI.Page
+    Inherits StringResourcePage
 
     ''' <summary>
     ''' Shared logger named after this page type; every catch block in the class writes to it and
