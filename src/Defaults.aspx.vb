@@ -716,8 +716,8 @@ Partial Public Class CreateCC
     End Function
     Public Function CheckValid(gRecaptchaResponse As String) As Boolean
 
-        Dim strRecaptchaPrivate As String = "YOUR_RECAPTCHA_SECRET_KEY"
-        Dim captchaRequest As WebRequest = WebRequest.Create("https://www.google.com/recaptcha/api/siteverify?secret=" & strRecaptchaPrivate & "&response=" & gRecaptchaResponse)
+        Dim strRecaptchaPrivate As String = Utils.GetConfigKey("RecaptchaSecretKey", "")
+        Dim captchaRequest As WebRequest = WebRequest.Create(Utils.GetConfigKey("RecaptchaVerifyURL", "https://www.google.com/recaptcha/api/siteverify") & "?secret=" & strRecaptchaPrivate & "&response=" & gRecaptchaResponse)
         captchaRequest.Method = "POST"
         Using captchaResponse As WebResponse = captchaRequest.GetResponse()
             Using responseStream As Stream = captchaResponse.GetResponseStream()

@@ -380,8 +380,8 @@ Partial Public Class ELROLIACreateCC
     End Function
 
     Function CheckValid(ByVal gRecaptchaResponse As String) As Boolean
-        Dim Secret As String = "YOUR_RECAPTCHA_SECRET_KEY"
-        Dim request As System.Net.WebRequest = System.Net.WebRequest.Create("https://www.google.com/recaptcha/api/siteverify?secret=" + Secret + "&response=" + gRecaptchaResponse)
+        Dim Secret As String = Utils.GetConfigKey("RecaptchaSecretKey", "")
+        Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(Utils.GetConfigKey("RecaptchaVerifyURL", "https://www.google.com/recaptcha/api/siteverify") & "?secret=" + Secret + "&response=" + gRecaptchaResponse)
         request.Method = "POST"
         ' Get the response.
         Using response As System.Net.WebResponse = request.GetResponse()

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="InvoicePayment.aspx.vb" Inherits="InvoicePayment" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="InvoicePayment.aspx.vb" Inherits="InvoicePayment" %>
 
 
 <!DOCTYPE html>
