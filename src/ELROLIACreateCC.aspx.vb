@@ -331,6 +331,7 @@ Partial Public Class ELROLIACreateCC
 
         If resOld.Card_Zip <> sZip Then
             If sOldData > "" Then
+                sOldData = String.Format("{0}, Card_Zip = {1}", sOldData, resOld.Card_Zip)
                 sNewData = String.Format("{0}, Card_Zip = {1}", sNewData, sZip)
             Else
                 sOldData = String.Format("Card_Zip = {0}", resOld.Card_Zip)
@@ -340,6 +341,7 @@ Partial Public Class ELROLIACreateCC
 
         If resOld.Card_Type <> sCardType Then
             If sOldData > "" Then
+                sOldData = String.Format("{0}, Card_Type = {1}", sOldData, resOld.Card_Type)
                 sNewData = String.Format("{0}, Card_Type = {1}", sNewData, sCardType)
             Else
                 sOldData = String.Format("Card_Type = {0}", resOld.Card_Type)

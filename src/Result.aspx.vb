@@ -104,7 +104,7 @@ Public Class Result
 
                         Else
 
-                            hdLanguage.Value = GetLanguageTag(sCustCode)
+                            hdLanguage.Value = GetLanguageTag(connectionString)
                         End If
                     Else
                         hdLanguage.Value = "en-US"

@@ -1,7 +1,9 @@
 ' Base of the pages whose compiled classes (src/ASP) write literal markup slices from a string
 ' resource that the site does not hold: the slices render as nothing, the server controls as usual.
+' Like the classes ASP.NET compiles from markup, the pages use session state.
 Public Class StringResourcePage
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Shadows Function ReadStringResource() As Object
         Return Nothing
