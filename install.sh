@@ -3,5 +3,5 @@
 set -e
 export DEBIAN_FRONTEND=noninteractive
 apt-get update
-apt-get install -y --no-install-recommends mono-devel mono-xsp4 ca-certificates-mono libsqlite3-0
+apt-get install -y --no-install-recommends mono-devel mono-xsp4 ca-certificates-mono libsqlite3-0 curl
 command -v npm >/dev/null || apt-get install -y --no-install-recommends nodejs npm
