@@ -44,7 +44,7 @@ Partial Public Class CreateCC
     End Function
 
     Public Function GetHostedControlsJavaScriptURL() As String
-        If (hdHostedControlsJavaScriptURL.Value > "") Then
+        If (hdHostedControlsJavaScriptURL.Value = "https://hostedpayments-ext.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js") Then
             Return hdHostedControlsJavaScriptURL.Value
         End If
         Return Utils.GetConfigKey("HostedControlsJavaScriptURL", "https://hostedpayments.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js")
@@ -70,6 +70,28 @@ Partial Public Class CreateCC
 
             ''as www
             If (sHostedPaymentsAccountId IsNot Nothing) AndAlso (sHostedPaymentsAccountId > "") Then
+                Dim sInfo As String = Request.QueryString("Info")
+                Dim parameters As String = ""
+
+                If Not String.IsNullOrEmpty(sInfo) AndAlso sInfo.StartsWith("102_") Then
+                    parameters = ProjectTools.DecryptParamsDataByAESZR(sInfo, "", True)
+                Else
+                    parameters = ProjectTools.Decrypt(sInfo, False)
+                End If
+                'the trip, customer, company and type come from the encrypted link, not from the posted fields
+                Dim arrInfo = Split(parameters, "[[!]]")
+                If arrInfo.Length > 1 Then
+                    hdTripID.Value = arrInfo(0)
+                    hdCustomerID.Value = arrInfo(1)
+                    hdCustCode.Value = arrInfo(2)
+                    hdInvoiceNumReq.Value = arrInfo(4)
+                    hdType.Value = If(arrInfo.Length > 5, arrInfo(5), "0")
+                    hdEntityID.Value = If(arrInfo.Length > 6, arrInfo(6), "")
+                    hdLcType.Value = If(arrInfo.Length > 7, arrInfo(7), "0")
+                Else
+                    rediectToResultPage(0)
+                    Return
+                End If
                 m_ConnectString = Functions.GetConnectStringByCustCode(hdCustCode.Value)
                 log.Info("hdCustCode.Value: " & hdCustCode.Value)
                 log.Info("hdTripID.Value: " & hdTripID.Value)
@@ -93,6 +115,10 @@ Partial Public Class CreateCC
                 sUrl = GroundPayAPI.GetELROLIAGroundPayFunctionURL("Token")
                 sParamTokenized = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}", hdCustCode.Value, hdTripID.Value, sHostedPaymentsAccountId, hdCustomerID.Value, hdLanguage.Value)
                 result = CallGetToken(sUrl, sParamTokenized)
+                If result Is Nothing Then
+                    rediectToResultPage(7)
+                    Return
+                End If
 
                 Dim cvvResponseCode As String = ""
                 Dim avsResponseCode As String = ""
@@ -119,15 +145,6 @@ Partial Public Class CreateCC
                         cardDetailsResponseCode = String.Format("{0}{1}", cardDetailsResponseCode, avsResponseCode)
                     End If
                     Dim bIsNotInsertDataToCustAcctHist As Boolean = False
-                    Dim sInfo As String = Request.QueryString("Info")
-                    Dim parameters As String = ""
-
-                    If Not String.IsNullOrEmpty(sInfo) AndAlso sInfo.StartsWith("102_") Then
-                        parameters = ProjectTools.DecryptParamsDataByAESZR(sInfo, "", True)
-                    Else
-                        parameters = ProjectTools.Decrypt(sInfo, False)
-                    End If
-
                     If (Utils.SplitStringBySeparator(parameters, "[[!]]", 9, "0") = "1") Then
                         bIsNotInsertDataToCustAcctHist = True
                     End If
@@ -408,10 +425,10 @@ Partial Public Class CreateCC
                             Case "0"
 
                                 divTripID.InnerHtml = String.Concat(GetText("Trip ID:", "ID du voyage:"), vbCrLf, arr(0))
-                                divContactName.InnerHtml = String.Concat(GetText("Contact Name:", "Nom du contact:"), vbCrLf, contactName)
+                                divContactName.InnerHtml = String.Concat(GetText("Contact Name:", "Nom du contact:"), vbCrLf, HttpUtility.HtmlEncode(contactName))
                             Case "1"
 
-                                divContactName.InnerHtml = String.Concat(GetText("Contact Name:", "Nom du contact:"), vbCrLf, contactName)
+                                divContactName.InnerHtml = String.Concat(GetText("Contact Name:", "Nom du contact:"), vbCrLf, HttpUtility.HtmlEncode(contactName))
                             Case "2"
                                 ' French- billing account
                                 divContactName.InnerHtml = String.Concat(GetText("Billing Account:", "Compte de facturation:"), vbCrLf, hdEntityID.Value)
@@ -426,10 +443,10 @@ Partial Public Class CreateCC
                             Case "0"
 
                                 divTripID.InnerHtml = String.Concat("Trip ID:  ", vbCrLf, arr(0))
-                                divContactName.InnerHtml = String.Concat("Contact Name:", vbCrLf, contactName)
+                                divContactName.InnerHtml = String.Concat("Contact Name:", vbCrLf, HttpUtility.HtmlEncode(contactName))
                             Case "1"
 
-                                divContactName.InnerHtml = String.Concat("Contact Name:", vbCrLf, contactName)
+                                divContactName.InnerHtml = String.Concat("Contact Name:", vbCrLf, HttpUtility.HtmlEncode(contactName))
 
                             Case "2"
                                 divContactName.InnerHtml = String.Concat("Billing Account:", vbCrLf, hdEntityID.Value)
@@ -498,7 +515,7 @@ Partial Public Class CreateCC
                     Dim sTerms As String = Functions.GetCompanyPolicy(hdCustomerID.Value, m_ConnectString)
                     If (isFSCA) Then
                         If Not hdLanguage.Value.Equals("en-US") Then
-                            sTerms = "Des frais de service, égaux au coût total du trajet, seront facturés pour toute annulation effectuée moins de 24 heures avant l'heure de prise en charge prévue dans la région métropolitaine de Boston, et moins de 24 heures avant l'heure locale en cas de trajet hors de l'État. SelleLor n'est pas responsable des vols ou des trains des passagers qui sont manqués, annulés, déviés ou retardés, ni de tout autre incident entraînant le non-respect de la politique d'annulation. Nous ferons de notre mieux pour répondre aux besoins du client dans ces cas, sous réserve de frais de temps d'attente, ou d'annulations tardives et de nouvelles réservations, sans porter préjudice aux autres clients ayant réservé. Les informations contenues dans ce document sont considérées comme véridiques et exactes, sauf correction notifiée à SelleLor. Pour toute réclamation concernant le service et pour obtenir des informations sur le transporteur, veuillez contacter SelleLor. Merci de ne pas obliger notre chauffeur à vous laisser au bord de la route. Soyez sages."
+                            If sTerms = "" Then sTerms = "Des frais de service, égaux au coût total du trajet, seront facturés pour toute annulation effectuée moins de 24 heures avant l'heure de prise en charge prévue dans la région métropolitaine de Boston, et moins de 24 heures avant l'heure locale en cas de trajet hors de l'État. SelleLor n'est pas responsable des vols ou des trains des passagers qui sont manqués, annulés, déviés ou retardés, ni de tout autre incident entraînant le non-respect de la politique d'annulation. Nous ferons de notre mieux pour répondre aux besoins du client dans ces cas, sous réserve de frais de temps d'attente, ou d'annulations tardives et de nouvelles réservations, sans porter préjudice aux autres clients ayant réservé. Les informations contenues dans ce document sont considérées comme véridiques et exactes, sauf correction notifiée à SelleLor. Pour toute réclamation concernant le service et pour obtenir des informations sur le transporteur, veuillez contacter SelleLor. Merci de ne pas obliger notre chauffeur à vous laisser au bord de la route. Soyez sages."
                             hdHeader.Value = "Conditions générales"
                             linkbutton.InnerText = "Conditions générales"
                         Else

@@ -39,7 +39,7 @@ Partial Public Class ELROLIACreateCC
     End Function
 
     Public Function GetHostedControlsJavaScriptURL() As String
-        If hdHostedControlsJavaScriptURL.Value > "" Then
+        If hdHostedControlsJavaScriptURL.Value = "https://hostedpayments-ext.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js" Then
             Return hdHostedControlsJavaScriptURL.Value
         Else
             Return Utils.GetConfigKey("HostedControlsJavaScriptURL", "https://hostedpayments.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js")
@@ -81,11 +81,11 @@ Partial Public Class ELROLIACreateCC
                         Me.hdTripID.Value = arrInfo(0)
 
                         If hdTripID.Value > "" Or hdTripID.Value.Equals("0") Then
-                            If arrInfo(9).Equals("1") Then
+                            If arrInfo.Length > 9 AndAlso arrInfo(9).Equals("1") Then
                                 divSetDefault.Style.Add("display", "none")
                             End If
                         End If
-                        hdPaymentbutton.Value = arrInfo(9)
+                        hdPaymentbutton.Value = Utils.SplitStringBySeparator(orginalParam, "[[!]]", 9, "0")
                         Me.hdCustomerID.Value = arrInfo(1)
                         Me.hdCustCode.Value = arrInfo(2)
                         log.Info(hdCustCode.Value)
@@ -192,9 +192,9 @@ Partial Public Class ELROLIACreateCC
                     Select Case hdType.Value
                         Case "0"
                             divTripID.InnerHtml = "Trip ID:  " + vbCrLf + arrInfo(0)
-                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + conTactName
+                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(conTactName)
                         Case "1"
-                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + conTactName
+                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(conTactName)
                         Case "2"
                             divContactName.InnerHtml = "Billing Account:" + vbCrLf + hdEntityID.Value
                             divSetDefault.Style.Add("display", "none")
@@ -442,6 +442,10 @@ Partial Public Class ELROLIACreateCC
             Dim bSetAsDefault As Boolean = chkSetDefault.Checked
 
             Dim GroundPayLCSresponse As GroundpayResponse = GetTokenClearText()
+            If GroundPayLCSresponse Is Nothing Then
+                rediectToResultPage(7)
+                Exit Sub
+            End If
             log.Info("GroundPay Response - isSuccessful: " & GroundPayLCSresponse.isSuccessful.ToString())
             Dim cvvResCode As String = ""
             Dim avsResCode As String = ""
@@ -645,7 +649,7 @@ Partial Public Class ELROLIACreateCC
             If (sCreateCCResponse > "") Then
                 responseResult = JsonConvert.DeserializeObject(Of GroundpayResponse)(sCreateCCResponse)
             End If
-            log.Info("GetTokenClearText Request: " & "102_" & ProjectTools.EncryptParamsDataByAES256(sParam, "", True))
+            log.Info("GetTokenClearText Request: " & sCreateCCUrl)
             log.Info("GetTokenClearText Response: " & ProjectTools.EncryptParamsDataByAES256(sCreateCCResponse, "", True))
 
         Catch ex As Exception

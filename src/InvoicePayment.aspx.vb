@@ -44,14 +44,13 @@ Partial Public Class InvoicePayment
         Return groundPayRes
     End Function
     ''' <summary>
-    ''' Returns the script URL for the hosted card controls. A non-empty hidden field wins; Load
-    ''' fills it only when the payment name contains "-EXT". Otherwise the configured key is used,
-    ''' falling back to the built-in default.
+    ''' Returns the script URL for the hosted card controls. The hidden field wins only when it
+    ''' holds the one URL that Load puts there when the payment name contains "-EXT", since a
+    ''' post can carry any value in it. Otherwise the configured key is used, falling back to the
+    ''' built-in default.
     ''' </summary>
     Public Function GetHostedControlsJavaScriptURL() As String
-        ' The comparison with "" is true for any non-empty string. A Nothing value compares as
-        ' empty and falls through to the config lookup.
-        If (hdHostedControlsJavaScriptURL.Value > "") Then
+        If (hdHostedControlsJavaScriptURL.Value = "https://hostedpayments-ext.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js") Then
             Return hdHostedControlsJavaScriptURL.Value
         End If
         ' default value
@@ -77,10 +76,11 @@ Partial Public Class InvoicePayment
 
                 ' The request status is checked again right before charging, so a request finished
                 ' or cancelled since the page loaded is not charged twice. The string result is
-                ' converted for the numeric comparison; only 0 continues, and unlike the
-                ' first-visit path no redirect is made here.
+                ' converted for the numeric comparison; only 0 continues, and any other value
+                ' redirects as the first-visit path does.
                 Dim result As String = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString)
                 If (result <> 0) Then
+                    rediectToResultPage(If(result = 1, GROUNDPAY_TRANSACTION_RESULT.COMPLETE, If(result = 4, GROUNDPAY_TRANSACTION_RESULT.CANCELED, GROUNDPAY_TRANSACTION_RESULT.EXPIRED)))
                     GoTo NoContinue
                 End If
 
@@ -90,6 +90,10 @@ Partial Public Class InvoicePayment
                 ' C1[$]42[$]1001[$]acct[$]street[$]zip[$]US[$]name[$]125.50.
                 Dim sTokenizedParam As String = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}[$]{5}[$]{6}[$]{7}[$]{8}", hdCustCode.Value, hdCustomerID.Value, hdTripID.Value, _accountId, txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, NameOnAccount.Value, hdAmount.Value)
                 Dim chargeResponse As GroundpayResponse = CallChargeByHostedPaymentsAccountId(sURL, sTokenizedParam)
+                If chargeResponse Is Nothing Then
+                    rediectToResultPage(7)
+                    GoTo NoContinue
+                End If
                 ' On success the form is hidden at once. Everything after this point records the
                 ' payment locally.
                 If chargeResponse.isSuccessful Then
@@ -533,9 +537,9 @@ NoContinue:
                 Dim issuerResponseDescription As String = ""
                 Dim avsResponseDescription As String = ""
                 If Not gpResponse.amountDetails Is Nothing Then
-                    ' The amount passes through Single before formatting, so for example 125.5 is
+                    ' The amount passes through Double before formatting, so for example 125.5 is
                     ' written as "125.5".
-                    Dim dTotalAmount As Single = gpResponse.amountDetails.approvedTotalAmount
+                    Dim dTotalAmount As Double = gpResponse.amountDetails.approvedTotalAmount
                     approvedTotalAmount = dTotalAmount.ToString()
                 End If
                 If Not gpResponse.issuerResponseDetails Is Nothing Then
@@ -543,7 +547,7 @@ NoContinue:
                     issuerResponseDescription = gpResponse.issuerResponseDetails.issuerResponseDescription
                     avsResponseDescription = gpResponse.issuerResponseDetails.avsResponseDescription
                 End If
-                rs = "GroundPay transaction result: responseCode=" & gpResponse.responseCode & "; isSuccessful=" & gpResponse.isSuccessful.ToString & "; transactionID=" & gpResponse.transactionID & "; approvedTotalAmount=" & approvedTotalAmount & "; issuerResponseCode=" & issuerResponseCode & "; issuerResponseDescription=" & issuerResponseDescription & "avsResponseDescription=" & avsResponseDescription
+                rs = "GroundPay transaction result: responseCode=" & gpResponse.responseCode & "; isSuccessful=" & gpResponse.isSuccessful.ToString & "; transactionID=" & gpResponse.transactionID & "; approvedTotalAmount=" & approvedTotalAmount & "; issuerResponseCode=" & issuerResponseCode & "; issuerResponseDescription=" & issuerResponseDescription & "; avsResponseDescription=" & avsResponseDescription
             End If
         Catch ex As Exception
             log.Error(ex)
@@ -552,8 +556,8 @@ NoContinue:
     End Function
     ''' <summary>
     ''' Builds the deposit row from the charge response. Any exception, such as a response without
-    ''' accountDetails, is logged, and the deposit is skipped while Load goes on to write the event
-    ''' log.
+    ''' accountDetails or a failed insert, is logged and thrown again, so Load does not mark the
+    ''' request paid nor redirect to success.
     ''' </summary>
     Private Sub InsertToDeposit(GroundResponse As GroundpayResponse, tripID As Integer)
         Try
@@ -573,6 +577,7 @@ NoContinue:
             Dim depositId As Integer = DepositService.InsertDeposit(newDeposit, m_ConnectString)
         Catch ex As Exception
             log.Error(ex)
+            Throw
         End Try
     End Sub
 

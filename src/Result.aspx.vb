@@ -186,8 +186,9 @@ Public Class Result
 
         Catch ex As Exception
             ' Any exception raised above, for example from Convert.ToInt32 or from request
-            ' validation of the query string, replaces the message with the English expired text;
-            ' the logo and hidden fields may already be partly set.
+            ' validation of the query string, is logged and replaces the message with the English
+            ' expired text; the logo and hidden fields may already be partly set.
+            Log.Error(ex)
             lblMessage.InnerText = "This request has expired."
 
         End Try

@@ -215,9 +215,9 @@ Partial Public Class UpdateCC
                         txtCardNumber.InnerHtml = card.CustomerAcct
                         NameOnAccount.Value = card.AcctName
 
-                        ' The month is formatted "00" to match the list values "01" to "12". If
-                        ' the year falls outside the current year plus 30, setting SelectedValue
-                        ' throws, the outer handler logs it and the remaining fields stay empty.
+                        ' The month is formatted "00" to match the list values "01" to "12". On
+                        ' this first load a year outside the current year plus 30 selects nothing,
+                        ' so the list shows its first year.
                         Dim dExpireDate As Date = card.Card_ExpDt
                         ddlHostedExpirationMonth.SelectedValue = dExpireDate.Month.ToString("00")
                         ddlHostedExpirationYear.SelectedValue = dExpireDate.Year
@@ -415,7 +415,7 @@ Partial Public Class UpdateCC
             If sURL > "" Then
                 ' A "[$]"-separated list of customer code, id, stored token, month, year, name,
                 ' street, zip and country. An empty function URL leaves response as Nothing, which
-                ' sends the code to the failure branch.
+                ' ends with result 7, as does a call that fails or a reply that cannot be read.
                 Dim sTokenizedParam As String = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}[$]{5}[$]{6}[$]{7}[$]{8}", _
                                                               hdCustCode.Value, _
                                                               hdCustomerID.Value, _
@@ -505,8 +505,10 @@ Partial Public Class UpdateCC
                 End If
 
 
+            ElseIf response Is Nothing Then
+                rediectToResultPage(7)
             Else
-                ' On failure the processing indicator is hidden and the first detail message from
+                ' On a refusal the processing indicator is hidden and the first detail message from
                 ' the service is shown; the page stays on the form.
                 loading.Style.Add("display", "none")
                 lbMessage.InnerText = response.responseDetails(0).message

@@ -23,6 +23,8 @@ Public Class JobTests
         Dim browser As New Browser
         Dim url As String = "ELROLIACreateCC.aspx?Info=" & Browser.Info("1002", "42", "C1", Browser.Now(), Db.NewRequest(), "0", "", "0", "0", "0")
         browser.Open(url)
+        Dim logFile As New IO.FileInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "src", "App_Data", "site.log"))
+        Dim logStart As Long = If(logFile.Exists, logFile.Length, 0)
 
         Dim reply As PageReply = browser.Post(url, "btnSubmit", "Save", "hdPayMethod", "0", "txtCardNumber", "5555 5555 5555 4444", "txtCVV", "321",
                                               "ddlHostedExpirationMonth", "06", "ddlHostedExpirationYear", "2031", "NameOnAccount", "John Roe", "txtCardBilling", "9 Pine Rd", "Zip", "02110")
@@ -30,6 +32,15 @@ Public Class JobTests
         Assert.Equal(302, reply.Status)
         Assert.StartsWith("C1[!]1[!]2[!]", Browser.Result(reply))
         Assert.Equal("John Roe", Db.Scalar("select AcctName from CustAcctHist where TripID = 1002 and CustomerAcct = '5555XXX4444'"))
+        ' What the site logged of it keeps no card number, not even encrypted.
+        Dim sLog As String
+        Using stream As New IO.FileStream(logFile.FullName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+            stream.Position = logStart
+            sLog = New IO.StreamReader(stream).ReadToEnd()
+        End Using
+        For Each logged As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(sLog, "102_[0-9A-F]+")
+            Assert.DoesNotContain("5555555555554444", ProjectTools.DecryptParamsDataByAESZR(logged.Value, "", True))
+        Next
     End Sub
 
     <Fact>

@@ -35,6 +35,38 @@ Public Class RefusalTests
     End Sub
 End Class
 
+' What the pages show and keep on ordinary input that the jobs' tests do not give.
+Public Class PageTests
+    <Fact>
+    Public Sub ContactNameIsShownAsText()
+        Db.Scalar("delete from Customers where CustomerID = 77")
+        Db.Scalar("insert into Customers (CustomerID, Name, ContactName, Country) values (77, 'Jones', 'Jones & <Co>', 'USA')")
+        For Each sPage As String In New String() {"CreateCC.aspx", "ELROLIACreateCC.aspx"}
+            Dim form As PageReply = New Browser().Open(sPage & "?Info=" & Browser.Info("1002", "77", "C1", Browser.Now(), Db.NewRequest(), "0", "", "0", "0", "0"))
+            Assert.Contains("Jones &amp; &lt;Co&gt;", form.Body)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ELROLIACreateCC_LinkWithoutTheLaterFieldsShowsTheForm()
+        Dim form As PageReply = New Browser().Open("ELROLIACreateCC.aspx?Info=" & Browser.Info("1002", "42", "C1", Browser.Now(), Db.NewRequest(), "0"))
+        Assert.Contains("<option selected=""selected"" value=""USA"">United States", form.Body)
+    End Sub
+
+    <Fact>
+    Public Sub FrenchSpeakingCustomersGetFrenchAndTheirOwnTerms()
+        Db.Scalar("update Settings set Value = '1' where Name in ('IsFullSteamCA', 'IsElmeRenCA')")
+        Try
+            Dim browser As New Browser With {.Language = "fr-CA"}
+            Assert.Equal("Votre moyen de paiement a été ajouté avec succès.", browser.Open("Result.aspx?result=" & ProjectTools.Encrypt("C1[!]1[!]3[!][!]0", False)).Text("lblMessage"))
+            Dim form As PageReply = browser.Open("CreateCC.aspx?Info=" & Browser.Info("1001", "42", "C1", Browser.Now(), Db.NewRequest(), "0", "", "0", "0", "0"))
+            Assert.Equal(CStr(Db.Scalar("select Value from Settings where Name = 'CompanyPolicy'")), form.Fields("hdTerms"))
+        Finally
+            Db.Scalar("update Settings set Value = '0' where Name in ('IsFullSteamCA', 'IsElmeRenCA')")
+        End Try
+    End Sub
+End Class
+
 Public Class RuleTests
     <Fact>
     Public Sub Encryption_WhatOnePageEncryptsTheNextDecrypts()

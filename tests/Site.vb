@@ -24,6 +24,10 @@ Public Class Browser
     Public Shared ReadOnly BaseUrl As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")
     Private ReadOnly m_Cookies As New CookieContainer
     Private m_Last As PageReply
+    ''' <summary>
+    ''' The browser's language (Accept-Language), when set.
+    ''' </summary>
+    Public Language As String
 
     Public Function Open(ByVal path As String) As PageReply
         m_Last = Send(path, Nothing)
@@ -46,6 +50,7 @@ Public Class Browser
         Dim request As HttpWebRequest = WebRequest.Create(BaseUrl & path)
         request.AllowAutoRedirect = False
         request.CookieContainer = m_Cookies
+        If Language IsNot Nothing Then request.Headers(HttpRequestHeader.AcceptLanguage) = Language
         If form IsNot Nothing Then
             request.Method = "POST"
             request.ContentType = "application/x-www-form-urlencoded"

@@ -1398,7 +1398,7 @@ Namespace ASP
             __w.Write(btnSubmit.ClientID)
             __w.Write("').disabled = true;" & vbCrLf & "            document.getElementById('")
             __w.Write(btnSubmit.ClientID)
-            __w.Write("').className = ""btn btn - primary disabled""" & vbCrLf &
+            __w.Write("').className = ""btn btn-primary disabled""" & vbCrLf &
                 "        }" & vbCrLf &
                 "        function onCaptchaError() {" & vbCrLf &
                 "            document.getElementById('")
