@@ -64,7 +64,6 @@ Partial Public Class CreateCC
         Dim result As GroundpayResponse
         log.Info("Request.Url: " & Request.Url.ToString())
         Try
-            Dim oGroundPay = New GroundPay()
             Dim sHostedPaymentsAccountId As String
             sHostedPaymentsAccountId = Request.Form("HostedPaymentsAccountId")
 
@@ -105,8 +104,6 @@ Partial Public Class CreateCC
                 Dim saveAs As String = ddlCountry.SelectedValue
                 Dim cardSaveAs As String = ddlSaveAs.SelectedValue
                 Dim defaultCard As Boolean = chkSetDefault.Checked
-
-                Dim preAuthAmount As Decimal = Utils.ObjectToDec(Utils.GetConfigKey("PreAuthAmount", "1"))
 
                 log.Info("hostedPaymentsAccountId: " & sHostedPaymentsAccountId)
                 Dim sUrl As String = ""
@@ -213,7 +210,7 @@ Partial Public Class CreateCC
                         Dim sUrlUpdateToken = GroundPayAPI.GetELROLIAGroundPayFunctionURL("UpdateToken")
                         If sUrlUpdateToken > "" Then
                             Dim sParamTokenizedUpdate = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}[$]{5}[$]{6}[$]{7}[$]{8}", hdCustCode.Value, hdCustomerID.Value, ProjectTools.Encrypt(strToken, False), mExpMonth, mExpYear, NameOnAccount.Value, txtCardBilling.Text, "", ddlCountry.SelectedValue)
-                            Dim groundPayUpdateTokenResponse As GroundpayResponse = CallUpdateTokenAPI(sUrlUpdateToken, sParamTokenizedUpdate)
+                            CallUpdateTokenAPI(sUrlUpdateToken, sParamTokenizedUpdate)
                         End If
 
                     End If
@@ -596,10 +593,9 @@ Partial Public Class CreateCC
         Dim result As GroundpayResponse = Nothing
         Try
 
-            Dim strParam = ProjectTools.EncryptParamsDataByAES(String.Format("{0}[$]{1}[$]{2}[$]{3}", hdCustCode.Value, hdTripID.Value, hostedPaymentsAccountId, hdCustomerID.Value), "", True)
-            Dim strParam1 = "102_" & strParam
+            Dim strParam = "102_" & ProjectTools.EncryptParamsDataByAES(String.Format("{0}[$]{1}[$]{2}[$]{3}", hdCustCode.Value, hdTripID.Value, hostedPaymentsAccountId, hdCustomerID.Value), "", True)
 
-            strResult = GroundPayAPI.GetTokenByhostedPaymentsAccountId(strParam1, m_ConnectString, CInt(hdType.Value))
+            strResult = GroundPayAPI.GetTokenByhostedPaymentsAccountId(strParam, m_ConnectString, CInt(hdType.Value))
             log.Info("Token Response length: " & If(strResult Is Nothing, 0, strResult.Length))
 
             result = JsonConvert.DeserializeObject(Of GroundpayResponse)(strResult)

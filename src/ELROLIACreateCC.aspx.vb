@@ -18,7 +18,7 @@ Partial Public Class ELROLIACreateCC
             oRes = JsonConvert.DeserializeObject(Of GroundpayResponse)(sResponse)
 
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
 
         Return oRes
@@ -32,7 +32,7 @@ Partial Public Class ELROLIACreateCC
             oRes = JsonConvert.DeserializeObject(Of GroundpayResponse)(sResponse)
 
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
 
         Return oRes
@@ -51,7 +51,6 @@ Partial Public Class ELROLIACreateCC
         loading.Style.Add("display", "block")
         log.Info("Request.Url: " + Request.Url.ToString())
         Try
-            Dim g As New GroundPay()
             Dim sHostedPaymentsAccountId = Request.Form.Item("HostedPaymentsAccountId")
             If sHostedPaymentsAccountId IsNot Nothing AndAlso sHostedPaymentsAccountId > "" Then
             ElseIf Not IsPostBack Then
@@ -59,7 +58,7 @@ Partial Public Class ELROLIACreateCC
                 Functions.LoadDataExpirationYear(ddlHostedExpirationYear)
 
                 If Request.QueryString("Info") IsNot Nothing Then
-                    Dim sParam As String = Request.QueryString("Info").ToString
+                    Dim sParam As String = Request.QueryString("Info")
                     Dim orginalParam = ""
 
                     isWebType.Value = "0"
@@ -219,16 +218,14 @@ Partial Public Class ELROLIACreateCC
                 End If
             End If
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
         loading.Style.Add("display", "none")
     End Sub
 
 
     Public Function GetAuthenticationKey() As String
-        Dim securityKey As String = "-9999"
-
-        Return securityKey
+        Return "-9999"
     End Function
 
     ''' <summary>
@@ -272,8 +269,6 @@ Partial Public Class ELROLIACreateCC
     End Sub
 
     Private Function GetCountryCode(ByVal sType As String, ByVal sCustomerID As String, ByVal m_ConnectString As String) As String
-        Dim ret As String = ""
-
         Dim country As String = ""
         If sType <> "2" And sType <> "3" Then
             Dim customer As Customer = CustomerService.GetCustomerByID(sCustomerID, m_ConnectString)
@@ -283,8 +278,7 @@ Partial Public Class ELROLIACreateCC
         If UCase(country) = "US" Or country = "" Or UCase(country) = "USA" Then
             country = "United States"
         End If
-        Dim cCode As String = Utils.ObjectToString(Functions.ExecuteScalarQuery(String.Format("select GroundPayCountry from Country where Name = '{0}' ", Utils.EscQuote(country)), m_ConnectString))
-        Return cCode
+        Return Utils.ObjectToString(Functions.ExecuteScalarQuery(String.Format("select GroundPayCountry from Country where Name = '{0}' ", Utils.EscQuote(country)), m_ConnectString))
     End Function
 
     Private Sub LogCreditCardChanges(ByVal resOld As ResDetailLine, ByVal sCustomerAcct As String, ByVal sNameOnCard As String, ByVal expDateCard As DateTime, ByVal sAddressCard As String, ByVal sZip As String, ByVal sCardType As String)
@@ -375,7 +369,7 @@ Partial Public Class ELROLIACreateCC
             Dim sResponse = GroundPayAPI.CallGroundPayByURL(sURL, "102_" & ProjectTools.EncryptParamsDataByAES256(sTokenizedParam, "", True))
             oRes = JsonConvert.DeserializeObject(Of GroundpayResponse)(sResponse)
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
 
         Return oRes
@@ -600,7 +594,7 @@ Partial Public Class ELROLIACreateCC
                 LoadImageForCC(hdPayMethod.Value)
             End If
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
     End Sub
     Private Sub LoadImageForCC(ByVal iPayMethod As Integer)
@@ -653,7 +647,7 @@ Partial Public Class ELROLIACreateCC
             log.Info("GetTokenClearText Response: " & ProjectTools.EncryptParamsDataByAES256(sCreateCCResponse, "", True))
 
         Catch ex As Exception
-            log.[Error](ex)
+            log.Error(ex)
         End Try
         Return responseResult
     End Function

@@ -5,9 +5,6 @@ Imports System.Net
 Imports System.IO
 Imports Newtonsoft.Json
 
-Public Class GroundPay
-End Class
-
 ''' <summary>
 ''' What the pages send to Result.aspx for an invoice payment (see its messages).
 ''' </summary>

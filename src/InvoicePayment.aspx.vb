@@ -120,22 +120,13 @@ Partial Public Class InvoicePayment
                         ' This payment method code is reused both in the hold-list caption and in
                         ' the redirect to the result page.
                         Dim payMethod As Integer = Utils.GetPaymentMethodByCardType(chargeResponse.accountDetails.paymentMethod)
-                        ' Keeps the first 4 BIN digits, then XXXXX, then the last four. For
-                        ' example, BIN 411111 with last four 1234 gives 4111XXXXX1234.
-                        ' InsertToDeposit instead stores the full BIN in front of the mask.
-                        Dim last4CCNum As String = Strings.Left(chargeResponse.accountDetails.cardBIN, 4) + "XXXXX" + chargeResponse.accountDetails.paymentAccountLast4
-                        Dim amount As Decimal = Utils.ObjectToDec(hdAmount.Value)
-                        Dim expirationYear As String = chargeResponse.accountDetails.expirationYear
-                        Dim expirationMonth As String = chargeResponse.accountDetails.expirationMonth
 
                         ' Runs only after the deposit and event log have been written. It is keyed
                         ' by the request number that was restored from ViewState.
                         ResdetailExtensionService.UpdateiDataCustomer(hdInvoiceNumReq.Value, m_ConnectString)
 
-                        Dim accountsReceivable As New GroundPayAccountsReceivable
-                        ' The instance created on the line above is replaced immediately. The
-                        ' Nothing check below covers trips that have no receivable record.
-                        accountsReceivable = GroundPayAPI.GetGroundPayAccountsReceivablebyTripID(CInt(hdTripID.Value), m_ConnectString)
+                        ' The Nothing check below covers trips that have no receivable record.
+                        Dim accountsReceivable As GroundPayAccountsReceivable = GroundPayAPI.GetGroundPayAccountsReceivablebyTripID(CInt(hdTripID.Value), m_ConnectString)
 
                         If (Not accountsReceivable Is Nothing) Then
                             ' A posted value of 0 means no method was chosen, so the card type
@@ -229,7 +220,6 @@ Partial Public Class InvoicePayment
                     End If
                     ' "Now" here is the database server's timestamp, not the web server clock.
                     Dim CurrentDate As DateTime = Functions.GetDateTimeStamp(m_ConnectString)
-                    Dim intHour As Integer = Functions.GetExprireInHour(m_ConnectString)
                     Dim invRequest As InvoiceRequest = InvoiceRequestService.GetInvoiceRequestByTripID(hdTripID.Value, m_ConnectString)
                     ' When the invoice request has a due date, it replaces the expiry carried in
                     ' the link and is also shown as the Due Date.
@@ -265,8 +255,7 @@ Partial Public Class InvoicePayment
                     divSuccessMessage.Visible = False
                     hdTripID.Value = SplitInfo(0)
                     hdCustomerID.Value = SplitInfo(1)
-                    Dim accountsReceivable As New GroundPayAccountsReceivable
-                    accountsReceivable = GroundPayAPI.GetGroundPayAccountsReceivablebyTripID(CInt(hdTripID.Value), m_ConnectString)
+                    Dim accountsReceivable As GroundPayAccountsReceivable = GroundPayAPI.GetGroundPayAccountsReceivablebyTripID(CInt(hdTripID.Value), m_ConnectString)
                     ' The balance is rounded to two decimals, so 125.456 becomes 125.46. This
                     ' rounded value is the one charged later.
                     hdAmount.Value = Math.Round(accountsReceivable.GroundPayAmountPaid, 2)
@@ -459,7 +448,7 @@ NoContinue:
     ''' logged error, the result is 0 or the last value read.
     ''' </summary>
     Private Function GetTotalbyTripId(tripID As String) As Decimal
-        Dim total As Decimal = CDec("0.0")
+        Dim total As Decimal = 0
         Try
             Dim strSQL As String = "select TotalDue from Reservations where tripid=@tripid"
             Using Connection As New SqlClient.SqlConnection(m_ConnectString)
@@ -574,7 +563,7 @@ NoContinue:
             newDeposit.Customeracct = GroundResponse.accountDetails.cardBIN + "XXXXX" + GroundResponse.accountDetails.paymentAccountLast4
             newDeposit.userid = hdCustomerID.Value
             newDeposit.transactionType = Constants.TransactionType.CCD
-            Dim depositId As Integer = DepositService.InsertDeposit(newDeposit, m_ConnectString)
+            DepositService.InsertDeposit(newDeposit, m_ConnectString)
         Catch ex As Exception
             log.Error(ex)
             Throw

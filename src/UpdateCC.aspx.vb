@@ -101,7 +101,6 @@ Partial Public Class UpdateCC
                     End If
 
 
-                    Dim isBacth As Boolean = False
                     Dim strConnect As String
                     ' The same customer-code lookup is repeated in btnSubmit_Click after the keys
                     ' are restored.
