@@ -147,9 +147,9 @@ Partial Public Class CreateCC
                     End If
 
                     'check again aspMax not insert more than 1 record into Resdetail
-                    Dim chechRes As String = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, Date.MinValue)
-                    log.Info("iDataCustomer check result: " & chechRes)
-                    If chechRes <> 0 Then
+                    Dim checkRes As String = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, Date.MinValue)
+                    log.Info("iDataCustomer check result: " & checkRes)
+                    If checkRes <> 0 Then
                         rediectToResultPage(7)
                         Return
                     End If
@@ -160,7 +160,7 @@ Partial Public Class CreateCC
                     If (iPaymentMethod = 0) Then
                         iPaymentMethod = Utils.GetPaymentMethodByCardType(result.accountDetails.paymentMethod)
                     End If
-                    Dim strCCLast4 = Left(result.accountDetails.cardBIN, 4) & "XXX" & result.accountDetails.paymentAccountLast4
+                    Dim strMaskedCC = Left(result.accountDetails.cardBIN, 4) & "XXX" & result.accountDetails.paymentAccountLast4
                     Dim strCardNameOnCard = Utils.ObjectToString(result.accountDetails.nameOnAccount)
                     Dim mExpMonth As String = Utils.ObjectToString(result.accountDetails.expirationMonth)
                     Dim mExpYear As String = Utils.ObjectToString(result.accountDetails.expirationYear)
@@ -173,8 +173,8 @@ Partial Public Class CreateCC
                         oEventDetail = ResdetaillineService.GetTripByID(CInt(hdTripID.Value), m_ConnectString, 0)
                         If (hdType.Value = 0) Then
                             ResdetailExtensionService.updateEncryptedCCDataResdetailExtensionbytripID(hdTripID.Value, strToken, saveAs, m_ConnectString, cardDetailsResponseCode)
-                            ResdetaillineService.UpdateCCInfo(hdTripID.Value, strCardNameOnCard, strCCLast4, expDateCard, sAddressCard, sZip, iPaymentMethod, m_ConnectString, cardSaveAs)
-                            LogCreditCardChanges(oEventDetail, strCCLast4, strCardNameOnCard, expDateCard, sAddressCard, sZip, cardSaveAs)
+                            ResdetaillineService.UpdateCCInfo(hdTripID.Value, strCardNameOnCard, strMaskedCC, expDateCard, sAddressCard, sZip, iPaymentMethod, m_ConnectString, cardSaveAs)
+                            LogCreditCardChanges(oEventDetail, strMaskedCC, strCardNameOnCard, expDateCard, sAddressCard, sZip, cardSaveAs)
                         End If
 
                     End If
@@ -193,7 +193,7 @@ Partial Public Class CreateCC
                             sInvoice = hdInvoiceNumReq.Value
                         End If
                         If Not bIsNotInsertDataToCustAcctHist Then
-                            CustAcctHistService.AddAcctHist(hdTripID.Value, hdCustomerID.Value, m_ConnectString, strCardNameOnCard, strCCLast4, expDateCard, sAddressCard, sZip, iPaymentMethod, strToken,
+                            CustAcctHistService.AddAcctHist(hdTripID.Value, hdCustomerID.Value, m_ConnectString, strCardNameOnCard, strMaskedCC, expDateCard, sAddressCard, sZip, iPaymentMethod, strToken,
                                     dateStamp, sInvoice, hdEntityID.Value, saveAs, cardSaveAs, defaultCard, cardDetailsResponseCode)
                         End If
                     ElseIf hdType.Value = "2" Then
@@ -202,7 +202,7 @@ Partial Public Class CreateCC
                         log.Info("iManual: " & iManual)
                         Dim sAccountGroup = ResdetailExtensionService.GetAccountGroup(hdInvoiceNumReq.Value, m_ConnectString)
                         log.Info("sAccountGroup: " & sAccountGroup)
-                        CreditCardHolderUsedForBillingAccountService.AddCreditCardHolderUsedForBillingAccount(hdEntityID.Value, m_ConnectString, strCardNameOnCard, strCCLast4, expDateCard, sAddressCard, sZip, iPaymentMethod, strToken,
+                        CreditCardHolderUsedForBillingAccountService.AddCreditCardHolderUsedForBillingAccount(hdEntityID.Value, m_ConnectString, strCardNameOnCard, strMaskedCC, expDateCard, sAddressCard, sZip, iPaymentMethod, strToken,
                                 dateStamp, hdInvoiceNumReq.Value, saveAs, cardSaveAs, iManual, sAccountGroup, cardDetailsResponseCode)
                     End If
 
@@ -223,7 +223,7 @@ Partial Public Class CreateCC
                     'is update in CardInfo
                     If hdCustomerID.Value = "0" Or isWebType.Value = "2" Or bIsNotInsertDataToCustAcctHist Then
                         'quick response
-                        Dim sParam = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}", hdCustCode.Value, 1, iPaymentMethod, strToken, strCardNameOnCard, strCCLast4, mExpYear)
+                        Dim sParam = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}", hdCustCode.Value, 1, iPaymentMethod, strToken, strCardNameOnCard, strMaskedCC, mExpYear)
                         sParam = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}[!]{7}", sParam, mExpMonth, sAddressCard, sZip, saveAs, iVirtualCard, cardSaveAs, If(defaultCard, 1, 0))
                         rediectToResultPage(1, iPaymentMethod, strToken, sParam, iVirtualCard)
                     ElseIf hdLcType.Value = "1" Then
@@ -287,14 +287,14 @@ Partial Public Class CreateCC
 
                     hdCEC.Value = "WebConsumerInitiated"
                     Dim arr = Split(parameters, "[[!]]")
-                    Dim d2 As Date = Nothing
+                    Dim invoiceDateReq As Date = Nothing
                     Dim dicMessage As New Dictionary(Of String, String)
                     If arr.Length > 1 Then
                         hdTripID.Value = arr(0)
                         hdCustomerID.Value = arr(1)
                         hdCustCode.Value = arr(2)
                         log.Info(hdCustCode.Value)
-                        d2 = Date.Parse(arr(3))
+                        invoiceDateReq = Date.Parse(arr(3))
                         m_ConnectString = Functions.GetConnectStringByCustCode(hdCustCode.Value)
 
                         hdInvoiceNumReq.Value = arr(4)
@@ -330,12 +330,12 @@ Partial Public Class CreateCC
 
                         End If
 
-                        Dim iOwnerID As String = "0"
+                        Dim sOwnerID As String = "0"
                         If (hdType.Value = "0") Then
-                            iOwnerID = Functions.GetOwnerIDByTripID(m_ConnectString, CInt(hdTripID.Value))
+                            sOwnerID = Functions.GetOwnerIDByTripID(m_ConnectString, CInt(hdTripID.Value))
                         End If
                         Dim strHTML5Environment As String = ""
-                        Functions.GetGroundPayInfo(m_ConnectString, iOwnerID, "", "", "", strHTML5Environment)
+                        Functions.GetGroundPayInfo(m_ConnectString, sOwnerID, "", "", "", strHTML5Environment)
                         If strHTML5Environment.ToUpper.Contains("-EXT") Then
                             hdHostedControlsJavaScriptURL.Value = "https://hostedpayments-ext.fullsteampay.net/js/hostedcontrols/2.0.0/fullsteam.hostedcontrols.js"
                         End If
@@ -384,11 +384,11 @@ Partial Public Class CreateCC
                         End If
                     End If
                     LoadGroundPayCA(m_ConnectString)
-                    Dim checkRes As Integer = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, d2)
+                    Dim checkRes As Integer = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, invoiceDateReq)
                     Dim currentTime As Date = Functions.GetDateTimeStamp(m_ConnectString)
                     'GMT -5 hour CA
                     Dim exprireInHour As Integer = Functions.GetExprireInHour(m_ConnectString)
-                    If currentTime > d2.AddHours(exprireInHour) Then
+                    If currentTime > invoiceDateReq.AddHours(exprireInHour) Then
                         divcontain.Visible = False
                         hdTripID.Value = ""
                         rediectToResultPage(0)
@@ -417,7 +417,7 @@ Partial Public Class CreateCC
                         End If
                     End If
                     If Functions.IsFullSteamCA(m_ConnectString) Then
-                        ' French-trip ID và Contact
+                        ' French - trip ID and contact
                         Select Case hdType.Value
                             Case "0"
 
@@ -454,7 +454,7 @@ Partial Public Class CreateCC
                         End Select
                     End If
 
-                    ' Логотип и информация о компании
+                    ' Company logo and information
                     Dim iLiveryWebServiceURL As String = Functions.GetILiveryWebServiceURL(hdCustCode.Value, ConfigurationManager.ConnectionStrings("sqlConnectionStringELROLIA").ConnectionString)
                     If (iLiveryWebServiceURL > "") Then
                         iLiveryWebServiceURL = iLiveryWebServiceURL.ToLower.Replace("service.svc", "") + "CompanyLogos/companyLogoL.jpg?v1"
@@ -763,7 +763,7 @@ Partial Public Class CreateCC
             End If
         End If
 
-        Return "en-US" ' Mặc định
+        Return "en-US" ' Default
     End Function
     Public Function GetText(ByVal enText As String, ByVal frText As String) As String
         If hdLanguage.Value = "fr-CA" Then

@@ -59,19 +59,19 @@ Partial Public Class ELROLIACreateCC
 
                 If Request.QueryString("Info") IsNot Nothing Then
                     Dim sParam As String = Request.QueryString("Info")
-                    Dim orginalParam = ""
+                    Dim originalParam = ""
 
                     isWebType.Value = "0"
                     'new encrypt
                     If Not String.IsNullOrEmpty(sParam) AndAlso sParam.StartsWith("102_") Then
-                        orginalParam = ProjectTools.DecryptParamsDataByAESZR(sParam, "", True)
+                        originalParam = ProjectTools.DecryptParamsDataByAESZR(sParam, "", True)
                         isWebType.Value = "3"
                     Else
-                        orginalParam = ProjectTools.Decrypt(sParam, False)
+                        originalParam = ProjectTools.Decrypt(sParam, False)
                     End If
 
 
-                    Dim arrInfo() As String = Split(orginalParam, "[[!]]")
+                    Dim arrInfo() As String = Split(originalParam, "[[!]]")
                     Dim invoiceDateReq As DateTime
 
                     If arrInfo.Length > 1 Then
@@ -84,7 +84,7 @@ Partial Public Class ELROLIACreateCC
                                 divSetDefault.Style.Add("display", "none")
                             End If
                         End If
-                        hdPaymentbutton.Value = Utils.SplitStringBySeparator(orginalParam, "[[!]]", 9, "0")
+                        hdPaymentbutton.Value = Utils.SplitStringBySeparator(originalParam, "[[!]]", 9, "0")
                         Me.hdCustomerID.Value = arrInfo(1)
                         Me.hdCustCode.Value = arrInfo(2)
                         log.Info(hdCustCode.Value)
@@ -106,7 +106,7 @@ Partial Public Class ELROLIACreateCC
                             Me.hdLcType.Value = arrInfo(7)
                         End If
 
-                        'get isWebTye
+                        'get isWebType
                         If arrInfo.Length > 8 AndAlso (arrInfo(8) = "1" Or arrInfo(8) = "2" Or arrInfo(8) = "4" Or arrInfo(8) = "5" Or arrInfo(8) = "6") Then
                             isWebType.Value = arrInfo(8)
                         End If
@@ -181,19 +181,19 @@ Partial Public Class ELROLIACreateCC
                     ''get result 
                     Me.hdTripID.Value = arrInfo(0)
                     Me.hdCustomerID.Value = arrInfo(1)
-                    Dim conTactName = ""
+                    Dim contactName = ""
                     If arrInfo(1) <> "0" Then
-                        conTactName = CustomerService.GetContactNameByCustomerID(arrInfo(1), m_ConnectString)
-                        If conTactName.Equals("") Then
-                            conTactName = CustomerService.GetNameByCustomerID(arrInfo(1), m_ConnectString)
+                        contactName = CustomerService.GetContactNameByCustomerID(arrInfo(1), m_ConnectString)
+                        If contactName.Equals("") Then
+                            contactName = CustomerService.GetNameByCustomerID(arrInfo(1), m_ConnectString)
                         End If
                     End If
                     Select Case hdType.Value
                         Case "0"
                             divTripID.InnerHtml = "Trip ID:  " + vbCrLf + arrInfo(0)
-                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(conTactName)
+                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(contactName)
                         Case "1"
-                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(conTactName)
+                            divContactName.InnerHtml = "Contact Name:" + vbCrLf + HttpUtility.HtmlEncode(contactName)
                         Case "2"
                             divContactName.InnerHtml = "Billing Account:" + vbCrLf + hdEntityID.Value
                             divSetDefault.Style.Add("display", "none")
@@ -208,8 +208,8 @@ Partial Public Class ELROLIACreateCC
                         companyLogo.Src = url
                     End If
 
-                    Dim CampCode = Functions.GetDefaultCountry(m_ConnectString)
-                    Functions.LoadCountryList(m_ConnectString, ddlCountry, CampCode, 0)
+                    Dim defaultCountry = Functions.GetDefaultCountry(m_ConnectString)
+                    Functions.LoadCountryList(m_ConnectString, ddlCountry, defaultCountry, 0)
                     Functions.GetCardTypeSaveAs(m_ConnectString, ddlSaveAs, "")
                 Else
                     divcontain.Visible = False
@@ -468,9 +468,9 @@ Partial Public Class ELROLIACreateCC
                     isNotInsertDataToCustAcctHist = True
                 End If
 
-                Dim isExpired As String = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, Nothing)
-                log.Info("iDataCustomer check result: " & isExpired)
-                If isExpired <> 0 Then
+                Dim checkRes As String = ResdetailExtensionService.CheckiDataCustomerReq(hdInvoiceNumReq.Value, m_ConnectString, Nothing)
+                log.Info("iDataCustomer check result: " & checkRes)
+                If checkRes <> 0 Then
                     rediectToResultPage(7)
                     Exit Sub
                 End If
@@ -478,7 +478,7 @@ Partial Public Class ELROLIACreateCC
                 Dim tripLine As ResDetailLine = Nothing
                 ResdetailExtensionService.UpdateiDataCustomer(hdInvoiceNumReq.Value, m_ConnectString)
 
-                Dim sS4digitnnd4 As String = ""
+                Dim sMaskedCC As String = ""
                 Dim chName As String = ""
                 Dim expdateMonth As String = ""
                 Dim expdateYear As String = ""
@@ -488,12 +488,12 @@ Partial Public Class ELROLIACreateCC
                     If iPaymentMethod = 0 Then
                         iPaymentMethod = Utils.GetPaymentMethodByCardType(GroundPayLCSresponse.accountDetails.paymentMethod)
                     End If
-                    sS4digitnnd4 = String.Concat(Left(GroundPayLCSresponse.accountDetails.cardBIN, 4), "XXX", GroundPayLCSresponse.accountDetails.paymentAccountLast4)
+                    sMaskedCC = String.Concat(Left(GroundPayLCSresponse.accountDetails.cardBIN, 4), "XXX", GroundPayLCSresponse.accountDetails.paymentAccountLast4)
                     chName = Utils.ObjectToString(GroundPayLCSresponse.accountDetails.nameOnAccount)
                     expdateMonth = Utils.ObjectToString(GroundPayLCSresponse.accountDetails.expirationMonth)
                     expdateYear = Utils.ObjectToString(GroundPayLCSresponse.accountDetails.expirationYear)
                 Else
-                    sS4digitnnd4 = String.Concat(Left(txtCardNumber.Text, 4), "XXX", Right(txtCardNumber.Text, 4))
+                    sMaskedCC = String.Concat(Left(txtCardNumber.Text, 4), "XXX", Right(txtCardNumber.Text, 4))
                     chName = Utils.ObjectToString(NameOnAccount.Value)
                     expdateMonth = Utils.ObjectToString(ddlHostedExpirationMonth.SelectedValue)
                     expdateYear = Utils.ObjectToString(ddlHostedExpirationYear.SelectedValue)
@@ -514,8 +514,8 @@ Partial Public Class ELROLIACreateCC
                     tripLine = ResdetaillineService.GetTripByID(hdTripID.Value, m_ConnectString, 0)
                     If hdType.Value = 0 Then
                         ResdetailExtensionService.updateEncryptedCCDataResdetailExtensionbytripID(hdTripID.Value, sToken, sCountryCode, m_ConnectString, sFullResponseCodeToSave)
-                        ResdetaillineService.UpdateCCInfo(hdTripID.Value, chName, sS4digitnnd4, cardexpired, txtBill, zipCode, iPaymentMethod, m_ConnectString, sCardType)
-                        LogCreditCardChanges(tripLine, sS4digitnnd4, chName, cardexpired, txtBill, zipCode, sCardType)
+                        ResdetaillineService.UpdateCCInfo(hdTripID.Value, chName, sMaskedCC, cardexpired, txtBill, zipCode, iPaymentMethod, m_ConnectString, sCardType)
+                        LogCreditCardChanges(tripLine, sMaskedCC, chName, cardexpired, txtBill, zipCode, sCardType)
                     End If
                 End If
 
@@ -533,18 +533,18 @@ Partial Public Class ELROLIACreateCC
                         sInvoiceNumReq = hdInvoiceNumReq.Value
                     End If
                     If Not isNotInsertDataToCustAcctHist Then
-                        CustAcctHistService.AddAcctHist(hdTripID.Value, hdCustomerID.Value, m_ConnectString, chName, sS4digitnnd4, cardexpired, txtBill, zipCode, iPaymentMethod, sToken, orderDate, sInvoiceNumReq, hdEntityID.Value, sCountryCode, sCardType, bSetAsDefault, sFullResponseCodeToSave)
+                        CustAcctHistService.AddAcctHist(hdTripID.Value, hdCustomerID.Value, m_ConnectString, chName, sMaskedCC, cardexpired, txtBill, zipCode, iPaymentMethod, sToken, orderDate, sInvoiceNumReq, hdEntityID.Value, sCountryCode, sCardType, bSetAsDefault, sFullResponseCodeToSave)
                     End If
                 ElseIf hdType.Value = "2" Then
                     'add to billing account
-                    CreditCardHolderUsedForBillingAccountService.AddCreditCardHolderUsedForBillingAccount(hdEntityID.Value, m_ConnectString, chName, sS4digitnnd4, cardexpired, txtBill, zipCode, iPaymentMethod, sToken, orderDate, hdInvoiceNumReq.Value, sCountryCode, sCardType, 1, "", sFullResponseCodeToSave)
+                    CreditCardHolderUsedForBillingAccountService.AddCreditCardHolderUsedForBillingAccount(hdEntityID.Value, m_ConnectString, chName, sMaskedCC, cardexpired, txtBill, zipCode, iPaymentMethod, sToken, orderDate, hdInvoiceNumReq.Value, sCountryCode, sCardType, 1, "", sFullResponseCodeToSave)
                 End If
 
                 Dim iVirtualCard As Integer = 0
                 If hdCustomerID.Value = "0" Or isWebType.Value = "2" Or isNotInsertDataToCustAcctHist Then
                     'Add param for WebService
 
-                    Dim sParamResult1 = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}", hdCustCode.Value, 1, iPaymentMethod, sToken, chName, sS4digitnnd4, expdateYear)
+                    Dim sParamResult1 = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}", hdCustCode.Value, 1, iPaymentMethod, sToken, chName, sMaskedCC, expdateYear)
                     Dim sParamResult2 = String.Format("{0}[!]{1}[!]{2}[!]{3}[!]{4}[!]{5}[!]{6}[!]{7}", sParamResult1, expdateMonth, txtBill, zipCode, sCountryCode, iVirtualCard, sCardType, If(bSetAsDefault, 1, 0))
 
                     rediectToResultPage(1, iPaymentMethod, sToken, sParamResult2, iVirtualCard)
@@ -559,7 +559,7 @@ Partial Public Class ELROLIACreateCC
                 End If
 
             Else
-                ' show message hare.
+                ' show message here.
                 If Not GroundPayLCSresponse.issuerResponseDetails Is Nothing Then
                     If txtCVV.Text > "" Then
                         If (Not GroundPayLCSresponse.issuerResponseDetails.cvvResponseCode Is Nothing) Then

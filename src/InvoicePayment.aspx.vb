@@ -67,8 +67,8 @@ Partial Public Class InvoicePayment
         Try
             ' This value comes from the posted form, not the query string. When it is non-empty it
             ' selects the charge path even on a postback.
-            Dim _accountId As String = Request.Form("HostedPaymentsAccountId")
-            If _accountId IsNot Nothing AndAlso _accountId > "" Then
+            Dim sHostedPaymentsAccountId As String = Request.Form("HostedPaymentsAccountId")
+            If sHostedPaymentsAccountId IsNot Nothing AndAlso sHostedPaymentsAccountId > "" Then
                 ' This must run before the connection string is looked up, because hdCustCode only
                 ' holds the customer code again once it is restored from ViewState.
                 RestoreInvoiceFields()
@@ -88,7 +88,7 @@ Partial Public Class InvoicePayment
                 ' Nine positional fields joined by "[$]": cust code, customer ID, trip ID, account
                 ' ID, billing street, zip, country, name on account, amount. For example:
                 ' C1[$]42[$]1001[$]acct[$]street[$]zip[$]US[$]name[$]125.50.
-                Dim sTokenizedParam As String = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}[$]{5}[$]{6}[$]{7}[$]{8}", hdCustCode.Value, hdCustomerID.Value, hdTripID.Value, _accountId, txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, NameOnAccount.Value, hdAmount.Value)
+                Dim sTokenizedParam As String = String.Format("{0}[$]{1}[$]{2}[$]{3}[$]{4}[$]{5}[$]{6}[$]{7}[$]{8}", hdCustCode.Value, hdCustomerID.Value, hdTripID.Value, sHostedPaymentsAccountId, txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, NameOnAccount.Value, hdAmount.Value)
                 Dim chargeResponse As GroundpayResponse = CallChargeByHostedPaymentsAccountId(sURL, sTokenizedParam)
                 If chargeResponse Is Nothing Then
                     rediectToResultPage(7)
@@ -154,18 +154,18 @@ Partial Public Class InvoicePayment
                                     ProcessedKey = String.Format("{0} - {1} - {2}  Receive Payment", Utils.FormatDate(Functions.GetDateTimeStamp(m_ConnectString), "MM/dd/yyyy hh:mm:ss tt"), "GroundPay", accountsReceivable.FirstTripID)
                                 End If
 
-                                Dim OptionDelivery As New TripBookProcessedHoldList
-                                OptionDelivery.Sequence = 0
-                                OptionDelivery.ProcessedKey = ProcessedKey
-                                OptionDelivery.LogDate = Now
+                                Dim holdListItem As New TripBookProcessedHoldList
+                                holdListItem.Sequence = 0
+                                holdListItem.ProcessedKey = ProcessedKey
+                                holdListItem.LogDate = Now
                                 ' Six "[!]"-separated fields: invoice ID, amount paid, card name,
                                 ' customer name, group invoice number and invoice date. Utils.Left
                                 ' cuts the whole caption to 1000 characters.
-                                OptionDelivery.Caption = Utils.Left(accountsReceivable.InvoiceID & "[!]" & accountsReceivable.GroundPayAmountPaid & "[!]" & Utils.GetCardNameByCardType(payMethod) & "[!]" & accountsReceivable.CustFullName & "[!]" & accountsReceivable.GroupInvoiceNum & "[!]" & accountsReceivable.InvoiceDate, 1000)
-                                OptionDelivery.LinkItem = "GroupInvoice:Save"
-                                OptionDelivery.OwnerID = 0
-                                OptionDelivery.TripID = Utils.ObjectToInteger(accountsReceivable.FirstTripID)
-                                TripBookProcessedHoldListService.Insert(OptionDelivery, m_ConnectString)
+                                holdListItem.Caption = Utils.Left(accountsReceivable.InvoiceID & "[!]" & accountsReceivable.GroundPayAmountPaid & "[!]" & Utils.GetCardNameByCardType(payMethod) & "[!]" & accountsReceivable.CustFullName & "[!]" & accountsReceivable.GroupInvoiceNum & "[!]" & accountsReceivable.InvoiceDate, 1000)
+                                holdListItem.LinkItem = "GroupInvoice:Save"
+                                holdListItem.OwnerID = 0
+                                holdListItem.TripID = Utils.ObjectToInteger(accountsReceivable.FirstTripID)
+                                TripBookProcessedHoldListService.Insert(holdListItem, m_ConnectString)
                             End If
                         End If
 
@@ -293,12 +293,12 @@ Partial Public Class InvoicePayment
                         ownerID = Functions.GetOwnerIDByTripID(m_ConnectString, hdTripID.Value)
                     End If
                     Dim PaymentName As String = ""
-                    Dim _HostName As String = ""
-                    Dim _ProviderID As String = ""
-                    Dim _TerminalID As String = ""
+                    Dim hostName As String = ""
+                    Dim providerID As String = ""
+                    Dim terminalID As String = ""
                     ' Only PaymentName is read after this call. It decides which hosted-controls
                     ' script is used.
-                    Functions.GetGroundPayInfo(m_ConnectString, ownerID, _HostName, _ProviderID, _TerminalID, PaymentName)
+                    Functions.GetGroundPayInfo(m_ConnectString, ownerID, hostName, providerID, terminalID, PaymentName)
                     ' The match is case-insensitive because of ToUpper. Storing the alternate URL
                     ' in a hidden field keeps it across the postback for
                     ' GetHostedControlsJavaScriptURL.

@@ -45,10 +45,10 @@ Public Class Result
     Private Sub Result_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             If Not IsPostBack Then
-                Dim nCodeProfil As Integer = 0
+                Dim nResultCode As Integer = 0
                 Dim bIsLevel2 As Boolean = False
                 Dim connectionString As String = ""
-                ' Without a "result" value, connectionString stays empty and nCodeProfil stays 0,
+                ' Without a "result" value, connectionString stays empty and nResultCode stays 0,
                 ' so the last block below shows "This request has expired." in English.
                 If Request.QueryString("result") IsNot Nothing Then
                     Dim sParam As String = Request.QueryString("result")
@@ -63,14 +63,14 @@ Public Class Result
                         sParamData = ProjectTools.Decrypt(Request.QueryString("result"), False)
                     End If
                     ' Fields are separated by "[!]". For "C123[!]4" the customer code is "C123"
-                    ' and nCodeProfil becomes 4, which shows the updated message. With no
-                    ' separator, nCodeProfil stays 0 and the message is the expired one. A
+                    ' and nResultCode becomes 4, which shows the updated message. With no
+                    ' separator, nResultCode stays 0 and the message is the expired one. A
                     ' non-numeric second field makes Convert.ToInt32 throw, which also ends in the
                     ' expired message.
                     Dim parametres() As String = Split(sParamData, "[!]")
                     Dim sCustCode As String = parametres(0)
                     If parametres.Length > 1 Then
-                        nCodeProfil = Convert.ToInt32(parametres(1))
+                        nResultCode = Convert.ToInt32(parametres(1))
                     End If
                     Dim sUrlLogo As String = Functions.GetILiveryWebServiceURL(sCustCode, ConfigurationManager.ConnectionStrings("sqlConnectionStringELROLIA").ConnectionString)
                     ' An empty or Nothing URL fails the > "" test, so the default logo from the
@@ -117,7 +117,7 @@ Public Class Result
                 ' and any code outside 1 to 7, including 0, means expired.
                 If connectionString > "" Then
                     If Not Functions.IsElmeRenCA(connectionString) Then
-                        Select Case nCodeProfil
+                        Select Case nResultCode
                             Case 1
                                 lblMessage.InnerText = "Your payment method has been successfully added."
                             Case 2
@@ -140,7 +140,7 @@ Public Class Result
                     Else
                         ' GetText reads hdLanguage, so French appears only when the tag chosen
                         ' above is exactly "fr-CA".
-                        Select Case nCodeProfil
+                        Select Case nResultCode
                             Case 1
                                 lblMessage.InnerText = GetText("Your payment method has been successfully added.", "Votre moyen de paiement a été ajouté avec succès.")
                             Case 2
@@ -161,7 +161,7 @@ Public Class Result
                         End Select
                     End If
                 Else
-                    Select Case nCodeProfil
+                    Select Case nResultCode
                         Case 1
                             lblMessage.InnerText = "Your payment method has been successfully added."
                         Case 2

@@ -115,10 +115,10 @@ Partial Public Class UpdateCC
                     ' For CA the selectedLanguageTag cookie wins when it is non-empty, otherwise
                     ' the browser language is used; non-CA is always en-US. This has to happen
                     ' before LoadGroundPayCA, whose labels come from GetText.
-                    Dim langCookieMN As HttpCookie = Request.Cookies("selectedLanguageTag")
+                    Dim langCookie As HttpCookie = Request.Cookies("selectedLanguageTag")
                     If hdIsCA.Value = "1" Then 'CA
-                        If langCookieMN IsNot Nothing AndAlso Not String.IsNullOrEmpty(langCookieMN.Value) Then
-                            hdLanguage.Value = langCookieMN.Value
+                        If langCookie IsNot Nothing AndAlso Not String.IsNullOrEmpty(langCookie.Value) Then
+                            hdLanguage.Value = langCookie.Value
                         Else
                             hdLanguage.Value = GetLanguageTag(strConnect)
                         End If
@@ -207,7 +207,7 @@ Partial Public Class UpdateCC
                         End If
                         divSetDefault.Style.Add("display", "none")
                     End If
-                    Dim strCountry, sCardType, sURLIV, sCardHide As String
+                    Dim strCountry, sCardType, sURLIV, sHideCaptcha As String
                     strCountry = ""
                     sCardType = ""
                     If card IsNot Nothing Then
@@ -271,11 +271,11 @@ Partial Public Class UpdateCC
                     Functions.GetCardTypeSaveAs(strConnect, ddlSaveAs, sCardType)
                     ' A value of "1" hides the CAPTCHA; web callers are forced to "0", so for them
                     ' only Utils.IsCaptchaEnabled decides.
-                    sCardHide = Functions.GetHideCaptcha(strConnect)
+                    sHideCaptcha = Functions.GetHideCaptcha(strConnect)
                     If isWebType.Value <> "0" Then
-                        sCardHide = "0"
+                        sHideCaptcha = "0"
                     End If
-                    If Utils.IsCaptchaEnabled And sCardHide <> "1" Then
+                    If Utils.IsCaptchaEnabled And sHideCaptcha <> "1" Then
                         isShowCaptcha.Value = "1"
                     End If
                     ' The asterisks mark street and zip as required when the connection's settings
@@ -431,8 +431,8 @@ Partial Public Class UpdateCC
                 ' This builds the first day of the month after the chosen one, and the services
                 ' below subtract one day, which gives the last day of the chosen month; month 02
                 ' in a leap year gives 1 March minus one day, 29 February.
-                Dim strDateSubmitted As New DateTime(ddlHostedExpirationYear.SelectedValue, System.Convert.ToInt32(ddlHostedExpirationMonth.SelectedValue), 1)
-                strDateSubmitted = strDateSubmitted.AddMonths(1)
+                Dim dMonthAfterExpiry As New DateTime(ddlHostedExpirationYear.SelectedValue, System.Convert.ToInt32(ddlHostedExpirationMonth.SelectedValue), 1)
+                dMonthAfterExpiry = dMonthAfterExpiry.AddMonths(1)
                 ' Type 4 writes nothing locally; all edited values travel to the result page in
                 ' the parameter.
                 If hdType.Value = "4" Then 'Web manage 
@@ -461,15 +461,15 @@ Partial Public Class UpdateCC
                     ' web default booking card, 7 writes into the trip, and the final branch is
                     ' reached only by type 2.
                     If hdType.Value <> "2" And hdType.Value <> "5" And hdType.Value <> "7" Then
-                        CustAcctHistService.UpdateAcctHist(hdAccthistKey.Value, strConnect, NameOnAccount.Value, strDateSubmitted.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, chkSetDefault.Checked, hdCustomerID.Value)
+                        CustAcctHistService.UpdateAcctHist(hdAccthistKey.Value, strConnect, NameOnAccount.Value, dMonthAfterExpiry.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, chkSetDefault.Checked, hdCustomerID.Value)
                     ElseIf hdType.Value = "5" Then
-                        CustAcctHistService.SaveCardInfoFromWebDefaultBooking(strConnect, hdPaymethodSelected.Value, NameOnAccount.Value, strDateSubmitted.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, chkSetDefault.Checked, hdCustomerID.Value)
+                        CustAcctHistService.SaveCardInfoFromWebDefaultBooking(strConnect, hdPaymethodSelected.Value, NameOnAccount.Value, dMonthAfterExpiry.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, chkSetDefault.Checked, hdCustomerID.Value)
 
                     ElseIf hdType.Value = "7" Then
-                        CustAcctHistService.UpdateCardInfoIntotrip(hdTripID.Value, strConnect, NameOnAccount.Value, strDateSubmitted.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, hdCustomerID.Value)
+                        CustAcctHistService.UpdateCardInfoIntotrip(hdTripID.Value, strConnect, NameOnAccount.Value, dMonthAfterExpiry.AddDays(-1), txtCardBilling.Text, Zip.Text, ddlCountry.SelectedValue, ddlSaveAs.SelectedValue, hdCustomerID.Value)
 
                     Else
-                        CreditCardHolderUsedForBillingAccountService.UpdateCreditCardHolderUsedForBillingAccount(hdCustomerID.Value, strConnect, NameOnAccount.Value, strDateSubmitted.AddDays(-1), txtCardBilling.Text, Zip.Text, ProjectTools.Decrypt(hdtoken.Value, False), ddlCountry.SelectedValue, ddlSaveAs.SelectedValue)
+                        CreditCardHolderUsedForBillingAccountService.UpdateCreditCardHolderUsedForBillingAccount(hdCustomerID.Value, strConnect, NameOnAccount.Value, dMonthAfterExpiry.AddDays(-1), txtCardBilling.Text, Zip.Text, ProjectTools.Decrypt(hdtoken.Value, False), ddlCountry.SelectedValue, ddlSaveAs.SelectedValue)
                     End If
                     ' Web callers get the edited fields in the result parameter; the others get
                     ' only the default parameter with result 4.
@@ -520,36 +520,36 @@ Partial Public Class UpdateCC
 
     ''' <summary>
     ''' Maps the PayMethod code to a card brand image, with a generic image for any unlisted code;
-    ''' sPath only adds a version query to the image URL.
+    ''' the version only adds a query to the image URL.
     ''' </summary>
     Private Sub LoadImageForCC(ByVal iPayMethod As Integer)
         Try
-            Dim sPath As Double
-            sPath = 1
+            Dim version As Double
+            version = 1
             'payMethodImage
             Select Case iPayMethod
                 Case 1 'American Express
 
 
-                    cardImage.Src = "Image/ae.svg?v=" & sPath
+                    cardImage.Src = "Image/ae.svg?v=" & version
 
                 Case 2 'Master Card
 
 
-                    cardImage.Src = "Image/mc.svg?v=" & sPath
+                    cardImage.Src = "Image/mc.svg?v=" & version
                 Case 3 'ViSA
 
 
-                    cardImage.Src = "Image/visa_new.svg?v=" & sPath
+                    cardImage.Src = "Image/visa_new.svg?v=" & version
                 Case 10 'Diners Club
-                    cardImage.Src = "Image/dc_new.svg?v=" & sPath
+                    cardImage.Src = "Image/dc_new.svg?v=" & version
                 Case 6  '"Discover"
-                    cardImage.Src = "Image/discover_new.svg?v=" & sPath
+                    cardImage.Src = "Image/discover_new.svg?v=" & version
                 Case 12 '"JCB"
-                    cardImage.Src = "Image/jcb.svg?v=" & sPath
+                    cardImage.Src = "Image/jcb.svg?v=" & version
                 Case Else
 
-                    cardImage.Src = "Image/CreditCard.png?v=" & sPath
+                    cardImage.Src = "Image/CreditCard.png?v=" & version
             End Select
         Catch ex As Exception
             log.Error(ex)
